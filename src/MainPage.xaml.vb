@@ -21,7 +21,8 @@ Partial Public Class MainPage
     End Sub
 
     Private Sub Button_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs)
-        ' Expects a selected row of type MyObject; with no selection, reading .ID throws.
+        ' Expects a selected row of type MyObject; with no selection, it does nothing.
+        If RadGridView1.SelectedItem Is Nothing Then Exit Sub
         Dim lID As Integer = CType(RadGridView1.SelectedItem, MyObject).ID
 
         'better (use with any class!)

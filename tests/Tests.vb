@@ -17,12 +17,7 @@ Public Class Tests
     End Sub
 
     <Fact>
-    Public Sub ClickWithRowSelectedReportsNothing()
-        Assert.Equal(Run(), Run("3", "click", "10", "click"))
-    End Sub
-
-    <Fact>
-    Public Sub ClickWithNoRowSelectedHandsThePageTheError()
-        Assert.StartsWith(Run() & "throw new Error(""Unhandled Error in Silverlight Application Object reference not set", Run("click"))
+    Public Sub ClickReportsNothing()
+        Assert.Equal(Run(), Run("click", "3", "click", "10", "click"))
     End Sub
 End Class
